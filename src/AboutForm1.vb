@@ -4,11 +4,12 @@ Public Class AboutForm1
     End Sub
 
     ''' <summary>
-    ''' Shows the file version of the add-in's assembly; OK closes the dialog through its
+    ''' Shows the version that start-up records as VersionInfo; OK closes the dialog through its
     ''' DialogResult.
     ''' </summary>
     Private Sub AboutForm1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim fvi As FileVersionInfo = FileVersionInfo.GetVersionInfo(GetType(AboutForm1).Assembly.Location)
-        Me.lblVersion.Text = "Version " & fvi.FileVersion
+        Using addin As New AddinModule
+            Me.lblVersion.Text = "Version " & addin.GetVersion()
+        End Using
     End Sub
 End Class
