@@ -88,7 +88,7 @@ Public Class AddinModule
     End Property
 
     Public Sub SetDefaults()
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\AutoBCC")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\AutoBCC").Close()
         My.Computer.Registry.CurrentUser.Close()
         ' Rewritten on every startup, so it always holds the running build's version.
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\AutoBCC", "VersionInfo", GetVersion)
@@ -141,9 +141,10 @@ Public Class AddinModule
                         For Each strExSubject In arrExclusions
                             ' Regex.Escape makes the keyword match literally, and \b limits it to
                             ' whole words. For example, "invoice" matches "Re: Invoice 42" but not
-                            ' "Invoices".
-                            strExpression = "\b" + Regex.Escape(strExSubject) + "\b"
-                            If Regex.IsMatch(Outmsg.Subject, strExpression, RegexOptions.IgnoreCase) Then
+                            ' "Invoices". Spaces around a keyword are trimmed, and an empty entry
+                            ' matches nothing.
+                            strExpression = "\b" + Regex.Escape(Trim(strExSubject)) + "\b"
+                            If Trim(strExSubject) <> "" AndAlso Regex.IsMatch(Outmsg.Subject, strExpression, RegexOptions.IgnoreCase) Then
                                 blnMatchesSubject = True
                             End If
                             If blnMatchesSubject Then Exit For ' no point running the function if we already found a match
@@ -158,8 +159,8 @@ Public Class AddinModule
                         blnMatchesSubject = True 'we want to consider everything from here on in as the default, and then if it matches a keyword take it out of exclusion
                         Dim arrInclusions As String() = Split(SubjectInclusions, ",")
                         For Each strInsubject In arrInclusions
-                            strExpression = "\b" + Regex.Escape(strInsubject) + "\b"
-                            If Regex.IsMatch(Outmsg.Subject, strExpression, RegexOptions.IgnoreCase) Then
+                            strExpression = "\b" + Regex.Escape(Trim(strInsubject)) + "\b"
+                            If Trim(strInsubject) <> "" AndAlso Regex.IsMatch(Outmsg.Subject, strExpression, RegexOptions.IgnoreCase) Then
                                 blnMatchesSubject = False
                             End If
                             If Not blnMatchesSubject Then Exit For ' no point running the function if we already found a match
@@ -168,7 +169,8 @@ Public Class AddinModule
                 End If
 
                 If blnMatchesSubject Then 'if a subject matches a word contained in our keyword inclusion/exclusion lists, process according to the setting
-                    If Not Outmsg Is Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(Outmsg)
+                    ' Cleared once released, so the Finally block does not release it a second time.
+                    If Not Outmsg Is Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(Outmsg) : Outmsg = Nothing
                     Exit Sub
                 Else 'do our thing, we aren't excluded
                     ' Saving first means the CC and BCC values read back include the recipients
