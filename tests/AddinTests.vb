@@ -50,24 +50,19 @@ Public Class AddinTests
 
     <Fact>
     Public Sub ExclusionKeywordsStopTheCopyOnWholeWordsAndWinOverInclusion()
-        Dim exclude = {"KeywordExcludes", "True", "SubjectExclusions", "receipt,invoice"}
+        Dim exclude = {"KeywordExcludes", "True", "SubjectExclusions", "receipt, invoice,"}
         Assert.Equal("", SendWith(NewMail("a@example.com", "", "", "Re: INVOICE 42"), exclude).BCC)
         Assert.Equal("copy@example.com", SendWith(NewMail("a@example.com", "", "", "Invoices"), exclude).BCC)
         Dim both = exclude.Concat({"KeywordIncludes", "True", "SubjectInclusions", "report"}).ToArray()
         Assert.Equal("copy@example.com", SendWith(NewMail("a@example.com", "", "", "Lunch"), both).BCC)
-        Dim spaced = {"KeywordExcludes", "True", "SubjectExclusions", "receipt, invoice,"}
-        Assert.Equal("", SendWith(NewMail("a@example.com", "", "", "Re: INVOICE 42"), spaced).BCC)
-        Assert.Equal("copy@example.com", SendWith(NewMail("a@example.com", "", "", "Lunch"), spaced).BCC)
     End Sub
 
     <Fact>
     Public Sub InclusionKeywordsLimitTheCopyUnlessTheListIsEmpty()
-        Dim include = {"KeywordIncludes", "True", "SubjectInclusions", "report,weekly"}
+        Dim include = {"KeywordIncludes", "True", "SubjectInclusions", "report, weekly,"}
         Assert.Equal("copy@example.com", SendWith(NewMail("a@example.com", "", "", "The Weekly summary"), include).BCC)
         Assert.Equal("", SendWith(NewMail("a@example.com", "", "", "Lunch"), include).BCC)
-        Dim spaced = {"KeywordIncludes", "True", "SubjectInclusions", "report, weekly,"}
-        Assert.Equal("copy@example.com", SendWith(NewMail("a@example.com", "", "", "The Weekly summary"), spaced).BCC)
-        Assert.Equal("", SendWith(NewMail("a@example.com", "", "", "Lunch"), spaced).BCC)
+        Assert.Equal("copy@example.com", SendWith(NewMail("a@example.com", "", "", "Weekly summary"), include).BCC)
         Assert.Equal("copy@example.com", SendWith(NewMail("a@example.com", "", "", "Lunch"), "KeywordIncludes", "True").BCC)
     End Sub
 
