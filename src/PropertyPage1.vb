@@ -53,13 +53,11 @@ Partial Public Class PropertyPage1
 
         ' Keywords are stored exactly as typed, comma separated as the group label asks, with no
         ' splitting or trimming here.
-        Dim txtSubjectInclusions As String = CStr(Me.txtSubjectInclusions.Text)
         My.Computer.Registry.SetValue(
-        "HKEY_CURRENT_USER\Software\AutoBCC", "SubjectInclusions", txtSubjectInclusions)
+        "HKEY_CURRENT_USER\Software\AutoBCC", "SubjectInclusions", txtSubjectInclusions.Text)
 
-        Dim txtSubjectExclusions As String = CStr(Me.txtSubjectExclusions.Text)
         My.Computer.Registry.SetValue(
-        "HKEY_CURRENT_USER\Software\AutoBCC", "SubjectExclusions", txtSubjectExclusions)
+        "HKEY_CURRENT_USER\Software\AutoBCC", "SubjectExclusions", txtSubjectExclusions.Text)
     End Sub
 
     ''' <summary>
@@ -92,7 +90,7 @@ Partial Public Class PropertyPage1
         ' Read the values from the registry and set corresponding control states accordingly
         Me.chkActivate.Checked =
         My.Computer.Registry.GetValue(
-        "HKEY_CURRENT_USER\Software\AutoBCC", "Enabled", CBool(0))
+        "HKEY_CURRENT_USER\Software\AutoBCC", "Enabled", False)
         ' If the AutoBCC key itself is absent, GetValue returns Nothing, which becomes False or
         ' empty text, so the defaults given here apply only when the key exists but the value does
         ' not.
@@ -101,22 +99,22 @@ Partial Public Class PropertyPage1
         "HKEY_CURRENT_USER\Software\AutoBCC", "DestinationAddress", "")
         Me.roCC.Checked =
         My.Computer.Registry.GetValue(
-        "HKEY_CURRENT_USER\Software\AutoBCC", "CC", CBool(0))
+        "HKEY_CURRENT_USER\Software\AutoBCC", "CC", False)
         ' roCC and roBCC share a group box, so setting one True clears the other; when both stored
         ' values are True, the later line (BCC) wins, and when both are False neither is selected.
         Me.roBCC.Checked =
         My.Computer.Registry.GetValue(
-        "HKEY_CURRENT_USER\Software\AutoBCC", "BCC", CBool(1))
+        "HKEY_CURRENT_USER\Software\AutoBCC", "BCC", True)
         Me.chkDisplay.Checked =
         My.Computer.Registry.GetValue(
-        "HKEY_CURRENT_USER\Software\AutoBCC", "DisplayBanner", CBool(1))
+        "HKEY_CURRENT_USER\Software\AutoBCC", "DisplayBanner", True)
         Me.roExclude.Checked =
         My.Computer.Registry.GetValue(
-        "HKEY_CURRENT_USER\Software\AutoBCC", "KeywordExcludes", CBool(0))
+        "HKEY_CURRENT_USER\Software\AutoBCC", "KeywordExcludes", False)
         ' Same rule as CC/BCC: Include is read last, so it wins when both stored values are True.
         Me.roInclude.Checked =
         My.Computer.Registry.GetValue(
-        "HKEY_CURRENT_USER\Software\AutoBCC", "KeywordIncludes", CBool(0))
+        "HKEY_CURRENT_USER\Software\AutoBCC", "KeywordIncludes", False)
         Me.txtSubjectExclusions.Text =
         My.Computer.Registry.GetValue(
         "HKEY_CURRENT_USER\Software\AutoBCC", "SubjectExclusions", "")
@@ -205,8 +203,8 @@ Partial Public Class PropertyPage1
     End Sub
 
     Private Sub btnAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAbout.Click
-        Dim aboutOBox As New AboutForm1
-        aboutOBox.ShowDialog()
+        Dim aboutBox As New AboutForm1
+        aboutBox.ShowDialog()
     End Sub
 
     Private Sub chkDisplay_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDisplay.CheckedChanged
