@@ -120,7 +120,7 @@ Public Class AddinModule
         Dim blnSent As Boolean = False
         Dim blnContinue As Boolean = True
         Dim blnMatchesSubject As Boolean = False
-        Dim strInsubject As String
+        Dim strInSubject As String
         Dim strExSubject As String
         Dim strExpression As String
         Try
@@ -158,9 +158,9 @@ Public Class AddinModule
                         ' copied.
                         blnMatchesSubject = True 'we want to consider everything from here on in as the default, and then if it matches a keyword take it out of exclusion
                         Dim arrInclusions As String() = Split(SubjectInclusions, ",")
-                        For Each strInsubject In arrInclusions
-                            strExpression = "\b" + Regex.Escape(Trim(strInsubject)) + "\b"
-                            If Trim(strInsubject) <> "" AndAlso Regex.IsMatch(Outmsg.Subject, strExpression, RegexOptions.IgnoreCase) Then
+                        For Each strInSubject In arrInclusions
+                            strExpression = "\b" + Regex.Escape(Trim(strInSubject)) + "\b"
+                            If Trim(strInSubject) <> "" AndAlso Regex.IsMatch(Outmsg.Subject, strExpression, RegexOptions.IgnoreCase) Then
                                 blnMatchesSubject = False
                             End If
                             If Not blnMatchesSubject Then Exit For ' no point running the function if we already found a match
@@ -190,7 +190,7 @@ Public Class AddinModule
                     Else
                         If Not strBCCRecipient = "" Then
                             If strBCCRecipient.IndexOf(AutoBccAddress, StringComparison.CurrentCultureIgnoreCase) = -1 Then
-                                e.Item.bCC = strBCCRecipient + ";" + AutoBccAddress
+                                e.Item.BCC = strBCCRecipient + ";" + AutoBccAddress
                             End If
                         Else
                             e.Item.BCC = AutoBccAddress
