@@ -8,8 +8,6 @@ Public Class AboutForm1
     ''' DialogResult.
     ''' </summary>
     Private Sub AboutForm1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Using addin As New AddinModule
-            Me.lblVersion.Text = "Version " & addin.GetVersion()
-        End Using
+        Me.lblVersion.Text = "Version " & AddinModule.GetVersion()
     End Sub
 End Class

@@ -108,7 +108,7 @@ Public Class AddinModule
         blnDebugOutput = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\AutoBCC", "DebugOutput", False)
     End Sub
 
-    Public Function GetVersion() As String
+    Public Shared Function GetVersion() As String
         Dim fvi As FileVersionInfo = FileVersionInfo.GetVersionInfo(Assembly.GetExecutingAssembly.Location)
         Return fvi.FileMajorPart & "." & fvi.FileMinorPart & "." & fvi.FileBuildPart & "." & fvi.FilePrivatePart
     End Function
